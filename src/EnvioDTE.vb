@@ -23,7 +23,7 @@ Public Class EnvioDTE
             sw.Flush()
             sw.Close()
 
-            Ini.GrabaIni("CONFIGURACION", "SERVIDOR", "http://localhost/")
+            Ini.GrabaIni("CONFIGURACION", "SERVIDOR", "localhost")
             Ini.GrabaIni("CONFIGURACION", "IMPRESORA", "SIN IMPRESORA DEFINIDA")
             Ini.GrabaIni("CONFIGURACION", "CARPETA", My.Application.Info.DirectoryPath)
             Ini.GrabaIni("CONFIGURACION", "INTERVALO", 30)
