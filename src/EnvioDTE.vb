@@ -289,6 +289,9 @@ Public Class EnvioDTE
     End Sub
 
     Private Sub SalirToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SalirToolStripMenuItem.Click
+        ' Mono does not add NotifyIcon1 to components, so Dispose would leave it (and its balloon)
+        ' to the finalizer, which hangs or fails once the program has ended.
+        NotifyIcon1.Dispose()
         Close()
         Dispose()
     End Sub
