@@ -106,10 +106,10 @@ Public Class EnvioDTE
 
         For Each filename In cada_archivo
 
-            ' IndexOf > 0 needs a non-empty prefix before the underscore. CInt then requires that
-            ' prefix to be numeric.
+            ' IndexOf > 0 needs a non-empty prefix before the underscore. A prefix that is not a
+            ' number gives 0, which no Case takes.
             If Path.GetFileName(filename).IndexOf("_") > 0 Then
-                nro_cada_archivo = CInt(Path.GetFileName(filename).Substring(0, Path.GetFileName(filename).IndexOf("_")))
+                Integer.TryParse(Path.GetFileName(filename).Substring(0, Path.GetFileName(filename).IndexOf("_")), nro_cada_archivo)
 
                 Select Case nro_cada_archivo
                     ' This list must match the codes in BtnGenera. Files with other codes stay in
@@ -140,21 +140,21 @@ Public Class EnvioDTE
 
 
         archi = ubic_archivo + "\" + elarchi
-        Dim objReader As New StreamReader(archi, Encoding.GetEncoding("ISO-8859-1"))
-        Dim lineascad As String = objReader.ReadToEnd()
-
-        Dim caracterv As Char = Chr(160)
-
-        i = 0
-
-        id_doc = CInt(elarchi.Substring(0, elarchi.IndexOf("_")))
-        ' Names look like "<code>_<number>.txt". For "33_1234.txt", IndexOf("_") is 2 and
-        ' IndexOf(".") is 7, so Substring(3, 4) gives 1234. The first dot must follow the
-        ' underscore.
-        eltipo = CInt(elarchi.Substring(elarchi.IndexOf("_") + 1, elarchi.IndexOf(".") - elarchi.IndexOf("_") - 1))
         impresora_elec = Nothing
 
         Try
+            id_doc = CInt(elarchi.Substring(0, elarchi.IndexOf("_")))
+            ' Names look like "<code>_<number>.txt". For "33_1234.txt", IndexOf("_") is 2 and
+            ' IndexOf(".") is 7, so Substring(3, 4) gives 1234. A name without that number goes
+            ' to the Catch before the file is opened.
+            eltipo = CInt(elarchi.Substring(elarchi.IndexOf("_") + 1, elarchi.IndexOf(".") - elarchi.IndexOf("_") - 1))
+
+            Dim objReader As New StreamReader(archi, Encoding.GetEncoding("ISO-8859-1"))
+            Dim lineascad As String = objReader.ReadToEnd()
+
+            Dim caracterv As Char = Chr(160)
+
+            i = 0
 
             ' The loop stops at 254, so character 255 is never examined. It keeps CR, LF, the
             ' range 32–173 and the listed accented codes, and strips everything else.
@@ -251,12 +251,15 @@ Public Class EnvioDTE
             W_request = New System.Net.WebClient()
             W_request.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
 
-            ' For example: docid=33_1234&comando=emitir&parametros=<printer>,4&datos=<text>.
+            ' For example: docid=33_1234&comando=emitir&parametros=<printer>,4&datos=<text>, with
+            ' the printer and the text URL-encoded.
             bytes = System.Text.Encoding.GetEncoding("ISO-8859-1").GetBytes("docid=" & id_doc.ToString & "_" & eltipo &
-                     "&comando=emitir&parametros=" & impresora_elec & "," & las_copias & "&datos=" & lineascad)
+                     "&comando=emitir&parametros=" & System.Web.HttpUtility.UrlEncode(impresora_elec, Encoding.GetEncoding("ISO-8859-1")) & "," & las_copias &
+                     "&datos=" & System.Web.HttpUtility.UrlEncode(lineascad, Encoding.GetEncoding("ISO-8859-1")))
 
             URI = "http://" + servidor + ":" + el_ambiente.ToString + "/ca4xml"
             bytesRes = W_request.UploadData(URI, "POST", bytes)
+            W_request.Dispose()
             respuesta2 = System.Text.Encoding.ASCII.GetString(bytesRes)
 
             Dim Lista As String() = Split(respuesta2, "|")

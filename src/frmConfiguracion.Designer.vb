@@ -72,7 +72,7 @@ Partial Class frmConfiguracion
         Me.Label4.Text = "Intervalo (seg.)"
         Me.nudIntervalo.Location = New System.Drawing.Point(120, 90)
         Me.nudIntervalo.Maximum = New Decimal(New Integer() {86400, 0, 0, 0})
-        Me.nudIntervalo.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.nudIntervalo.Minimum = New Decimal(New Integer() {3, 0, 0, 0})
         Me.nudIntervalo.Name = "nudIntervalo"
         Me.Label5.Location = New System.Drawing.Point(12, 119)
         Me.Label5.Name = "Label5"

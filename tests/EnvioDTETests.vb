@@ -28,7 +28,7 @@ Public Class EnvioDTETests
     End Function
 
     Private Function Iniciar(ByVal puerto As Integer, ByVal intervalo As Integer) As EnvioDTE
-        File.WriteAllLines(dirini, {"[CONFIGURACION]", "SERVIDOR=127.0.0.1", "IMPRESORA=PDF", "CARPETA=" & Carpeta,
+        File.WriteAllLines(dirini, {"[CONFIGURACION]", "SERVIDOR=127.0.0.1", "IMPRESORA=PDF+", "CARPETA=" & Carpeta,
             "INTERVALO=" & intervalo, "COPIAS=2", "AMBIENTE=" & puerto, "FORMATO=1", "RUTFIRMANTE=76123456",
             "DVFIRMANTE=K", "OFICINARESOL=80", "FECHARESOL=14-02-2014", "NUMERORESOL=42"})
         Return Mostrar()
@@ -62,7 +62,7 @@ Public Class EnvioDTETests
     <Fact>
     Public Sub InicioConIni_CargaLasVariablesYArrancaElEnvio()
         Dim f As EnvioDTE = Iniciar(5050, 7)
-        Assert.Equal({"127.0.0.1", "PDF", Carpeta, "K", "14-02-2014", "42"}, {servidor, imp_doc_elec, ubic_archivo, el_dvf, la_fechares, el_numerores})
+        Assert.Equal({"127.0.0.1", "PDF+", Carpeta, "K", "14-02-2014", "42"}, {servidor, imp_doc_elec, ubic_archivo, el_dvf, la_fechares, el_numerores})
         Assert.Equal({7, 2, 5050, 1, 76123456, 80}, {el_intervalo, las_copias, el_ambiente, el_formato, el_rutf, la_oficinares})
         Assert.True(f.Timer1.Enabled)
         Assert.Equal(7000, f.Timer1.Interval)
@@ -128,7 +128,9 @@ Public Class EnvioDTETests
         Dim puerto As Integer = PuertoLibre()
         Dim servicio As New Threading.Thread(Sub() Ca4xml.Main({"76123456-7", "33:1-100", puerto.ToString()})) With {.IsBackground = True}
         servicio.Start()
-        Archivo("33_15.txt", "Total" & ChrW(160) & "1" & ChrW(7) & " cañón é" & vbCrLf)
+        Archivo("33_15.txt", "Total" & ChrW(160) & "1" & ChrW(7) & " cañón é&a=1+2%" & vbCrLf)
+        Archivo("33_.txt", "sin folio")
+        Archivo("ab_1.txt", "sin codigo")
         Archivo("61_15.txt", "nota")
         Archivo("99_1.txt", "otro")
         Archivo("notas.txt", "sin codigo")
@@ -137,8 +139,8 @@ Public Class EnvioDTETests
         Esperar(Function() Not File.Exists(Path.Combine(Carpeta, "33_15.txt")))
 
         Dim emitido As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "emitidos", "33_15.txt"), Latin1)
-        Assert.Equal("PDF,2" & vbCrLf & "Total1 cañón é" & vbCrLf, emitido)
-        Assert.Equal({"61_15.txt", "99_1.txt", "EnvioDTE.ini", "notas.txt"}, Directory.GetFiles(Carpeta).Select(Function(n) Path.GetFileName(n)).OrderBy(Function(n) n))
+        Assert.Equal("PDF+,2" & vbCrLf & "Total1 cañón é&a=1+2%" & vbCrLf, emitido)
+        Assert.Equal({"33_.txt", "61_15.txt", "99_1.txt", "ab_1.txt", "EnvioDTE.ini", "notas.txt"}, Directory.GetFiles(Carpeta).Select(Function(n) Path.GetFileName(n)).OrderBy(Function(n) n))
     End Sub
 
     <Fact>

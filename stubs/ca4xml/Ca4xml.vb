@@ -39,19 +39,11 @@ Public Module Ca4xml
     End Sub
 
     Private Function Atender(ByVal cuerpo As String) As String
-        ' datos va sin codificar: es todo lo que sigue a "&datos=".
-        Dim p As Integer = cuerpo.IndexOf("&datos=")
-        If p < 0 Then Return Falla("", "Falta el campo datos")
-        Dim datos As String = cuerpo.Substring(p + 7)
-        Dim campos As New Dictionary(Of String, String)
-        For Each par In cuerpo.Substring(0, p).Split("&"c)
-            Dim igual As Integer = par.IndexOf("=")
-            If igual > 0 Then campos(par.Substring(0, igual)) = par.Substring(igual + 1)
-        Next
-        Dim comando As String = If(campos.ContainsKey("comando"), campos("comando"), "")
+        Dim campos = HttpUtility.ParseQueryString(cuerpo, Latin1)
+        Dim comando As String = campos("comando")
         If comando <> "emitir" Then Return Falla(comando, "Comando no reconocido: " & comando)
-        If Not campos.ContainsKey("parametros") Then Return Falla(comando, "Faltan los parametros")
-        Dim docid As String = If(campos.ContainsKey("docid"), campos("docid"), "")
+        If campos("parametros") Is Nothing OrElse campos("datos") Is Nothing Then Return Falla(comando, "Faltan parametros o datos")
+        Dim docid As String = campos("docid") & ""
         Dim partes As String() = docid.Split("_"c)
         Dim codigo, folio As Integer
         If partes.Length <> 2 OrElse Not Integer.TryParse(partes(0), codigo) OrElse Not Integer.TryParse(partes(1), folio) Then
@@ -59,7 +51,7 @@ Public Module Ca4xml
         End If
         Dim respuesta As String() = {"1", comando, codigo, folio, docid, Rut, "Documento emitido"}
         If Rangos.Exists(Function(r) r(0) = codigo AndAlso folio >= r(1) AndAlso folio <= r(2)) Then
-            File.WriteAllText(Path.Combine(Carpeta, docid & ".txt"), campos("parametros") & vbCrLf & datos, Latin1)
+            File.WriteAllText(Path.Combine(Carpeta, docid & ".txt"), campos("parametros") & vbCrLf & campos("datos"), Latin1)
         Else
             respuesta(0) = "0"
             respuesta(6) = "No se encontro un certificado CAF para el tipo " & codigo & " folio " & folio
