@@ -27,7 +27,7 @@ Partial Class EnvioDTE
         Me.StyleManager1 = New DevComponents.DotNetBar.StyleManager(Me.components)
         Me.NotifyIcon1 = New System.Windows.Forms.NotifyIcon(Me.components)
         Me.Menu_Emergente = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.OnfiguraciónToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ConfiguraciónToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.PausarEnvíoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ReiniciarEnvíoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
@@ -50,15 +50,15 @@ Partial Class EnvioDTE
         'Menu_Emergente
         '
         Me.Menu_Emergente.AllowMerge = False
-        Me.Menu_Emergente.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OnfiguraciónToolStripMenuItem, Me.PausarEnvíoToolStripMenuItem, Me.ReiniciarEnvíoToolStripMenuItem, Me.SalirToolStripMenuItem})
+        Me.Menu_Emergente.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ConfiguraciónToolStripMenuItem, Me.PausarEnvíoToolStripMenuItem, Me.ReiniciarEnvíoToolStripMenuItem, Me.SalirToolStripMenuItem})
         Me.Menu_Emergente.Name = "Menu_Emergente"
         Me.Menu_Emergente.Size = New System.Drawing.Size(152, 92)
         '
-        'OnfiguraciónToolStripMenuItem
+        'ConfiguraciónToolStripMenuItem
         '
-        Me.OnfiguraciónToolStripMenuItem.Name = "OnfiguraciónToolStripMenuItem"
-        Me.OnfiguraciónToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
-        Me.OnfiguraciónToolStripMenuItem.Text = "Configuración"
+        Me.ConfiguraciónToolStripMenuItem.Name = "ConfiguraciónToolStripMenuItem"
+        Me.ConfiguraciónToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
+        Me.ConfiguraciónToolStripMenuItem.Text = "Configuración"
         '
         'PausarEnvíoToolStripMenuItem
         '
@@ -97,7 +97,7 @@ Partial Class EnvioDTE
     Friend WithEvents StyleManager1 As DevComponents.DotNetBar.StyleManager
     Friend WithEvents NotifyIcon1 As System.Windows.Forms.NotifyIcon
     Friend WithEvents Menu_Emergente As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents OnfiguraciónToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ConfiguraciónToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
     Friend WithEvents PausarEnvíoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ReiniciarEnvíoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -66,7 +66,7 @@ Public Class EnvioDTE
     ''' Sending stops while the dialog is open, and it restarts afterwards even if it was paused
     ''' before.
     ''' </summary>
-    Private Sub OnfiguraciónToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OnfiguraciónToolStripMenuItem.Click
+    Private Sub ConfiguraciónToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConfiguraciónToolStripMenuItem.Click
         Timer1.Stop()
         Timer1.Tag = "STOP"
         PausarEnvíoToolStripMenuItem.Enabled = False
@@ -112,23 +112,23 @@ Public Class EnvioDTE
                 Integer.TryParse(Path.GetFileName(filename).Substring(0, Path.GetFileName(filename).IndexOf("_")), nro_cada_archivo)
 
                 Select Case nro_cada_archivo
-                    ' This list must match the codes in BtnGenera. Files with other codes stay in
+                    ' This list must match the codes in GeneraDocumento. Files with other codes stay in
                     ' the folder untouched.
                     Case 30, 32, 35, 38, 45, 50, 55, 60, 40, 101, 102, 103, 104, 105, 106, 108, 33, 34, 39, 46, 56, 61, 52, 801, 802, 803, 804, 805, 806
-                        BtnGenera(Path.GetFileName(filename))
+                        GeneraDocumento(Path.GetFileName(filename))
                 End Select
             End If
         Next
     End Sub
 
-    Private Sub BtnGenera(ByRef elarchi As String)
+    Private Sub GeneraDocumento(ByRef elarchi As String)
         Dim i As Integer
         Dim Nombre_TD As String = Nothing
         Dim fin_registro As Boolean
         Dim id_doc As Integer
         Dim respuesta2 As String
 
-        Dim eltipo As Integer
+        Dim folio As Integer
 
         Dim archi As String
 
@@ -147,7 +147,7 @@ Public Class EnvioDTE
             ' Names look like "<code>_<number>.txt". For "33_1234.txt", IndexOf("_") is 2 and
             ' IndexOf(".") is 7, so Substring(3, 4) gives 1234. A name without that number goes
             ' to the Catch before the file is opened.
-            eltipo = CInt(elarchi.Substring(elarchi.IndexOf("_") + 1, elarchi.IndexOf(".") - elarchi.IndexOf("_") - 1))
+            folio = CInt(elarchi.Substring(elarchi.IndexOf("_") + 1, elarchi.IndexOf(".") - elarchi.IndexOf("_") - 1))
 
             Dim objReader As New StreamReader(archi, Encoding.GetEncoding("ISO-8859-1"))
             Dim lineascad As String = objReader.ReadToEnd()
@@ -253,7 +253,7 @@ Public Class EnvioDTE
 
             ' For example: docid=33_1234&comando=emitir&parametros=<printer>,4&datos=<text>, with
             ' the printer and the text URL-encoded.
-            bytes = System.Text.Encoding.GetEncoding("ISO-8859-1").GetBytes("docid=" & id_doc.ToString & "_" & eltipo &
+            bytes = System.Text.Encoding.GetEncoding("ISO-8859-1").GetBytes("docid=" & id_doc.ToString & "_" & folio &
                      "&comando=emitir&parametros=" & System.Web.HttpUtility.UrlEncode(impresora_elec, Encoding.GetEncoding("ISO-8859-1")) & "," & las_copias &
                      "&datos=" & System.Web.HttpUtility.UrlEncode(lineascad, Encoding.GetEncoding("ISO-8859-1")))
 
@@ -268,26 +268,26 @@ Public Class EnvioDTE
             ' file deleted; any other reply leaves it to be sent again on the next tick.
             If Lista(0) = "1" Then
                 fin_registro = True
-                Mensaje_Balloom(Me, Nombre_TD + " - " + eltipo.ToString, "Generado Correctamente", 3, 1)
+                Mensaje_Balloon(Me, Nombre_TD + " - " + folio.ToString, "Generado Correctamente", 3, 1)
                 File.Delete(archi)
             Else
                 fin_registro = False
                 If Lista.Length >= 7 Then
                     If Lista(6).ToString.ToUpper.Contains("NO SE ENCONTRO UN CERTIFICADO CAF PARA") Then
                         ' The CAF message takes the RUT from field 5 and the folio from field 3.
-                        Mensaje_Balloom(Me, "Fallo en la Generación del DTE", "NO SE ENCONTRO UN CERTIFICADO CAF PARA RUT " + Lista(5) + " FOLIO " + Lista(3), 5, 1)
+                        Mensaje_Balloon(Me, "Fallo en la Generación del DTE", "NO SE ENCONTRO UN CERTIFICADO CAF PARA RUT " + Lista(5) + " FOLIO " + Lista(3), 5, 1)
                         Exit Sub
                     End If
                 End If
                 ' If the reply has fewer than 7 fields, Lista(6) throws and the Catch shows the
                 ' ERROR balloon instead.
-                Mensaje_Balloom(Me, "Fallo en la Generación del DTE:", vbCrLf + vbCrLf + Lista(6).ToUpper, 5, 1)
+                Mensaje_Balloon(Me, "Fallo en la Generación del DTE:", vbCrLf + vbCrLf + Lista(6).ToUpper, 5, 1)
             End If
 
         Catch ex As Exception
             fin_registro = False
             ' The timeout is three seconds shorter than the interval, e.g. 30 gives 27.
-            Mensaje_Balloom(Me, "ERROR", ex.Message + vbLf + elarchi, el_intervalo - 3, 1)
+            Mensaje_Balloon(Me, "ERROR", ex.Message + vbLf + elarchi, el_intervalo - 3, 1)
         End Try
     End Sub
 

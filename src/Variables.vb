@@ -21,7 +21,7 @@ Module Variables
     ''' <summary>
     ''' Muestra un globo en el ícono de bandeja del formulario durante los segundos indicados.
     ''' </summary>
-    Public Sub Mensaje_Balloom(ByVal formulario As EnvioDTE, ByVal titulo As String, ByVal texto As String, ByVal segundos As Integer, ByVal icono As ToolTipIcon)
+    Public Sub Mensaje_Balloon(ByVal formulario As EnvioDTE, ByVal titulo As String, ByVal texto As String, ByVal segundos As Integer, ByVal icono As ToolTipIcon)
         formulario.NotifyIcon1.BalloonTipTitle = titulo
         formulario.NotifyIcon1.BalloonTipText = texto
         formulario.NotifyIcon1.BalloonTipIcon = icono

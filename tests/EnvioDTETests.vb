@@ -90,7 +90,7 @@ Public Class EnvioDTETests
                                    reloj.Stop()
                                    accion(Application.OpenForms.OfType(Of frmConfiguracion)().Single())
                                End Sub
-        Formulario.OnfiguraciónToolStripMenuItem.PerformClick()
+        Formulario.ConfiguraciónToolStripMenuItem.PerformClick()
     End Sub
 
     <Fact>
