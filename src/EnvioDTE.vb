@@ -135,12 +135,10 @@ Public Class EnvioDTE
         Dim bytes As Byte()
         Dim bytesRes As Byte()
         Dim URI As String
-        Dim impresora_elec As String
         Dim W_request As WebClient
 
 
         archi = ubic_archivo + "\" + elarchi
-        impresora_elec = Nothing
 
         Try
             id_doc = CInt(elarchi.Substring(0, elarchi.IndexOf("_")))
@@ -152,13 +150,9 @@ Public Class EnvioDTE
             Dim objReader As New StreamReader(archi, Encoding.GetEncoding("ISO-8859-1"))
             Dim lineascad As String = objReader.ReadToEnd()
 
-            Dim caracterv As Char = Chr(160)
-
-            i = 0
-
             ' The loop stops at 254, so character 255 is never examined. It keeps CR, LF, the
             ' range 32–173 and the listed accented codes, and strips everything else.
-            For i = 0 To 256 - 2
+            For i = 0 To 254
                 Select Case (i)
                     ' 160 lies inside 32–173 and would otherwise be kept, so it is removed here
                     ' first.
@@ -246,15 +240,13 @@ Public Class EnvioDTE
             End Select
 
 
-            impresora_elec = imp_doc_elec
-
             W_request = New System.Net.WebClient()
             W_request.Headers.Add("Content-Type", "application/x-www-form-urlencoded")
 
             ' For example: docid=33_1234&comando=emitir&parametros=<printer>,4&datos=<text>, with
             ' the printer and the text URL-encoded.
             bytes = System.Text.Encoding.GetEncoding("ISO-8859-1").GetBytes("docid=" & id_doc.ToString & "_" & folio &
-                     "&comando=emitir&parametros=" & System.Web.HttpUtility.UrlEncode(impresora_elec, Encoding.GetEncoding("ISO-8859-1")) & "," & las_copias &
+                     "&comando=emitir&parametros=" & System.Web.HttpUtility.UrlEncode(imp_doc_elec, Encoding.GetEncoding("ISO-8859-1")) & "," & las_copias &
                      "&datos=" & System.Web.HttpUtility.UrlEncode(lineascad, Encoding.GetEncoding("ISO-8859-1")))
 
             URI = "http://" + servidor + ":" + el_ambiente.ToString + "/ca4xml"
@@ -268,26 +260,26 @@ Public Class EnvioDTE
             ' file deleted; any other reply leaves it to be sent again on the next tick.
             If Lista(0) = "1" Then
                 fin_registro = True
-                Mensaje_Balloon(Me, Nombre_TD + " - " + folio.ToString, "Generado Correctamente", 3, 1)
+                Mensaje_Balloon(Me, Nombre_TD + " - " + folio.ToString, "Generado Correctamente", 3, ToolTipIcon.Info)
                 File.Delete(archi)
             Else
                 fin_registro = False
                 If Lista.Length >= 7 Then
-                    If Lista(6).ToString.ToUpper.Contains("NO SE ENCONTRO UN CERTIFICADO CAF PARA") Then
+                    If Lista(6).ToUpper.Contains("NO SE ENCONTRO UN CERTIFICADO CAF PARA") Then
                         ' The CAF message takes the RUT from field 5 and the folio from field 3.
-                        Mensaje_Balloon(Me, "Fallo en la Generación del DTE", "NO SE ENCONTRO UN CERTIFICADO CAF PARA RUT " + Lista(5) + " FOLIO " + Lista(3), 5, 1)
+                        Mensaje_Balloon(Me, "Fallo en la Generación del DTE", "NO SE ENCONTRO UN CERTIFICADO CAF PARA RUT " + Lista(5) + " FOLIO " + Lista(3), 5, ToolTipIcon.Info)
                         Exit Sub
                     End If
                 End If
                 ' If the reply has fewer than 7 fields, Lista(6) throws and the Catch shows the
                 ' ERROR balloon instead.
-                Mensaje_Balloon(Me, "Fallo en la Generación del DTE:", vbCrLf + vbCrLf + Lista(6).ToUpper, 5, 1)
+                Mensaje_Balloon(Me, "Fallo en la Generación del DTE:", vbCrLf + vbCrLf + Lista(6).ToUpper, 5, ToolTipIcon.Info)
             End If
 
         Catch ex As Exception
             fin_registro = False
             ' The timeout is three seconds shorter than the interval, e.g. 30 gives 27.
-            Mensaje_Balloon(Me, "ERROR", ex.Message + vbLf + elarchi, el_intervalo - 3, 1)
+            Mensaje_Balloon(Me, "ERROR", ex.Message + vbLf + elarchi, el_intervalo - 3, ToolTipIcon.Info)
         End Try
     End Sub
 
