@@ -1,6 +1,6 @@
 ' STAND-IN for the ca4xml document-emission service, which can't be had here; it signs nothing.
 '   ca4xml.exe <rut> <code>:<from>-<to> [...] [port]     (port 5002 unless given)
-' Emits on 127.0.0.1 what a CAF range covers, keeps it in emitidos\<docid>.txt beside itself
+' Emits on 127.0.0.1 and localhost what a CAF range covers, keeps it in emitidos\<docid>.txt beside itself
 ' (parametros, then the text) and answers ok (1 or 0)|comando|code|folio|docid|rut|message.
 Public Module Ca4xml
     Private ReadOnly Latin1 As Encoding = Encoding.GetEncoding("ISO-8859-1")
@@ -25,6 +25,7 @@ Public Module Ca4xml
         Directory.CreateDirectory(Carpeta)
         Dim oyente As New HttpListener()
         oyente.Prefixes.Add("http://127.0.0.1:" & puerto & "/ca4xml/")
+        oyente.Prefixes.Add("http://localhost:" & puerto & "/ca4xml/")
         oyente.Start()
         Console.WriteLine("ca4xml escuchando en http://127.0.0.1:" & puerto & "/ca4xml, RUT " & Rut)
         Do
